@@ -832,7 +832,7 @@ Error_Handler:
         cboEncoding.Items.Add("UTF-7")
         cboEncoding.Items.Add("UTF-32")
         cboEncoding.Items.Add("Default")
-        cboEncoding.Items.Add("Best Guess")
+        cboEncoding.Items.Add("BestGuess")
     End Sub
 
     Private Sub WriteToLog(ByRef title As String, ByRef msg As String)
