@@ -162,3 +162,50 @@ Friend Module PageDriver
     End Sub
 
 End Module
+
+''' <summary>
+''' A converter, a new Contacts folder and the two counter labels, for the tests of CVCard's own
+''' rules; the settings are cleared first.
+''' </summary>
+Public MustInherit Class ConverterTests
+
+    Protected ReadOnly Converter As New VCardConverter.VCardConverterShared.CVCard With {.OutlookVersion = "16.0.0.0"}
+    Protected ReadOnly Folder As Outlook.MAPIFolder = NewFolder()
+    Protected ReadOnly Imported As New Label With {.Text = "0"}
+    Protected ReadOnly Updated As New Label With {.Text = "0"}
+
+    Protected Sub New()
+        SaveSettings()
+    End Sub
+
+    Protected Shared Function NewFolder() As Outlook.MAPIFolder
+        Return New Outlook.Application().GetNamespace("MAPI").Folders(0)
+    End Function
+
+    Protected Shared Function WriteFile(name As String, text As String) As String
+        Dim fileName = Path.Combine(NewDirectory(), name)
+        File.WriteAllText(fileName, text)
+        Return fileName
+    End Function
+
+    ''' <summary>
+    ''' A contact with every text property set to its name and characters that need escaping or
+    ''' quoting, and a birthday.
+    ''' </summary>
+    Protected Function FullContact() As Outlook.ContactItem
+        Dim contact As Outlook.ContactItem = Folder.Items.Add()
+        For Each field In GetType(Outlook.ContactItem).GetProperties().Where(Function(p) p.PropertyType Is GetType(String) AndAlso p.Name <> "FullName")
+            field.SetValue(contact, field.Name & " a,b;c ""q"" é\" & vbCrLf & "end")
+        Next
+        contact.Birthday = #5/17/1980#
+        contact.Save()
+        Return contact
+    End Function
+
+    Protected Shared Sub AssertSameContact(expected As Outlook.ContactItem, actual As Outlook.ContactItem)
+        For Each field In GetType(Outlook.ContactItem).GetProperties()
+            Assert.Equal(field.GetValue(expected), field.GetValue(actual))
+        Next
+    End Sub
+
+End Class
