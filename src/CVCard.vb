@@ -97,7 +97,7 @@ Namespace Global.VCardConverter.VCardConverterShared
             While index < lines.Length
                 Dim line As String = lines(index)
                 index += 1
-                While index < lines.Length AndAlso lines(index).StartsWith(" ") OrElse index < lines.Length AndAlso lines(index).StartsWith(vbTab)
+                While index < lines.Length AndAlso (lines(index).StartsWith(" ") OrElse lines(index).StartsWith(vbTab))
                     line &= lines(index).Substring(1)
                     index += 1
                 End While
@@ -267,7 +267,8 @@ Namespace Global.VCardConverter.VCardConverterShared
                 AddLine(card, version21, "ADR", "HOME", "", "", .HomeAddressStreet, .HomeAddressCity,
                         .HomeAddressState, .HomeAddressPostalCode, .HomeAddressCountry)
                 AddLine(card, version21, "URL", "", .WebPage)
-                AddLine(card, version21, "BDAY", "", GetField(contact, "Birthday").Replace("-", If(version21, "", "-")))
+                Dim birthday As String = GetField(contact, "Birthday")
+                AddLine(card, version21, "BDAY", "", If(version21, birthday.Replace("-", ""), birthday))
                 AddLine(card, version21, "NOTE", "", .Body)
             End With
             Return card.Append("END:VCARD" & vbCrLf).ToString()
@@ -344,7 +345,7 @@ Namespace Global.VCardConverter.VCardConverterShared
             Dim bytes As New List(Of Byte)
             Dim index As Integer = 0
             While index < value.Length
-                If value(index) = "="c AndAlso index + 2 < value.Length + 0 AndAlso Uri.IsHexDigit(value(index + 1)) AndAlso Uri.IsHexDigit(value(index + 2)) Then
+                If value(index) = "="c AndAlso index + 2 < value.Length AndAlso Uri.IsHexDigit(value(index + 1)) AndAlso Uri.IsHexDigit(value(index + 2)) Then
                     bytes.Add(Convert.ToByte(value.Substring(index + 1, 2), 16))
                     index += 3
                 Else

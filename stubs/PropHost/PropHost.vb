@@ -21,12 +21,12 @@ Public Class HostForm
 
     Public ReadOnly Host As Host
     Public ReadOnly Page As Control
-    Public ReadOnly ApplyButton As New Button With {.Text = "Apply", .Enabled = False, .Location = New Point(395, 415)}
-    Public ReadOnly StatusLine As New Label With {.Location = New Point(8, 405), .Size = New Size(380, 50)}
+    Public ReadOnly ApplyButton As New Button With {.Text = "Apply", .Enabled = False, .Location = New Point(395, 425)}
+    Public ReadOnly StatusLine As New Label With {.Location = New Point(8, 405), .Size = New Size(380, 70)}
 
     Public Sub New()
         Text = "VCard Converter properties"
-        ClientSize = New Size(480, 460)
+        ClientSize = New Size(480, 480)
         Host = New Host(Me, New Outlook.Application())
         ' The prop container knows the page by its ProgId only.
         Page = CreateObject("UC1_NET.UC1")
