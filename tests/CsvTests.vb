@@ -68,7 +68,7 @@ Public Class CsvTests
         Dim target = NewDirectory()
         Converter.ExportToCSV(Folder, target)
         Converter.ExportToCSV(Folder, target)
-        Assert.Equal(files.Split("|"c), Directory.GetFiles(target).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
+        Assert.Equal(files.Split("|"c), FileNames(target))
     End Sub
 
     <Fact>

@@ -58,6 +58,13 @@ Friend Module PageDriver
         Return contact
     End Function
 
+    ''' <summary>
+    ''' The names of the directory's files, in order.
+    ''' </summary>
+    Function FileNames(folderPath As String) As IEnumerable(Of String)
+        Return Directory.GetFiles(folderPath).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f)
+    End Function
+
     Function NewDirectory() As String
         Dim result = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(result)

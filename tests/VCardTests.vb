@@ -38,7 +38,7 @@ Public Class VCardTests
         Find(Of Control)(form, "txtSaveFolder").Text = target
         form.ApplyButton.PerformClick()
         Click(form, "cmdExport")
-        Assert.Equal({"Ann Lee.vcf", "Bob Ray.vcf"}, Directory.GetFiles(target).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
+        Assert.Equal({"Ann Lee.vcf", "Bob Ray.vcf"}, FileNames(target))
         Dim card = File.ReadAllText(Path.Combine(target, "Ann Lee.vcf"))
         Assert.StartsWith("BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "PRODID:-//VCardConverter//Outlook 16.0.0.0//EN" & vbCrLf, card)
         Assert.Contains(vbCrLf & "N:Lee;Ann;;;" & vbCrLf & "FN:Ann Lee" & vbCrLf, card)
@@ -94,7 +94,7 @@ Public Class VCardTests
         Dim target = NewDirectory()
         Converter.ExportVCards(Folder, target)
         Converter.ExportVCards(Folder, target)
-        Assert.Equal(files.Split("|"c), Directory.GetFiles(target).Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
+        Assert.Equal(files.Split("|"c), FileNames(target))
     End Sub
 
     <Theory>
@@ -103,7 +103,7 @@ Public Class VCardTests
     <InlineData("UTF-8", "UTF-8", &H42)>
     Sub Export_WritesInSavedEncodingAndImportReadsIt(exportEncoding As String, importEncoding As String, firstByte As Byte)
         SaveSettings("Encoding", exportEncoding)
-        Dim contact = AddContact(Folder, "Zoë", "Ünal")
+        AddContact(Folder, "Zoë", "Ünal")
         Dim target = NewDirectory()
         Converter.ExportVCards(Folder, target)
         Dim card = Directory.GetFiles(target).Single()
