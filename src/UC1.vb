@@ -169,10 +169,10 @@ Imports ElnetoShared
                 m_importFolder = engine.YSGetFolder(m_importFolderEntryId, m_importFolderStoreId)
                 engine = Nothing
             Else
-                ' Only the folder name is compared. The cached folder is kept when the configured
-                ' folder has the same name, even if its entry or store id differs. The CSV import
-                ' shares this cache and compares it against its own configured name.
-                If (m_importFolder.Name <> m_importFolderName) Then
+                ' The cached folder is kept only when its entry and store ids are the configured
+                ' ones; a folder of the same name elsewhere is looked up again. The CSV import
+                ' shares this cache and compares it against its own configured ids.
+                If (m_importFolder.EntryID <> m_importFolderEntryId Or m_importFolder.StoreID <> m_importFolderStoreId) Then
                     m_importFolder = Nothing
                     Dim engine As IEngineAPI = m_host.engine
                     m_importFolder = engine.YSGetFolder(m_importFolderEntryId, m_importFolderStoreId)
@@ -245,13 +245,13 @@ Error_Handler:
         Dim dr As DialogResult = OpenFileDialog1.ShowDialog()
         If dr = DialogResult.OK Then
             ' This is the same m_importFolder as the vCard import. A folder cached there is reused
-            ' here only when its name matches m_importCSVFolderName.
+            ' here only when its ids match m_importCSVFolderEntryId and m_importCSVFolderStoreId.
             If (m_importFolder Is Nothing) Then
                 Dim engine As IEngineAPI = m_host.engine
                 m_importFolder = engine.YSGetFolder(m_importCSVFolderEntryId, m_importCSVFolderStoreId)
                 engine = Nothing
             Else
-                If (m_importFolder.Name <> m_importCSVFolderName) Then
+                If (m_importFolder.EntryID <> m_importCSVFolderEntryId Or m_importFolder.StoreID <> m_importCSVFolderStoreId) Then
                     m_importFolder = Nothing
                     Dim engine As IEngineAPI = m_host.engine
                     m_importFolder = engine.YSGetFolder(m_importCSVFolderEntryId, m_importCSVFolderStoreId)
@@ -802,9 +802,9 @@ Error_Handler:
         lastLineNumber = 54.0
         LoadEncoding()
 
-        ' The stored name goes into the editable combo text as it is. With no stored value, the
-        ' combo shows UTF-8.
-        cboEncoding.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "UTF-8")
+        ' The stored value is the fixed name; the combo shows the language string of the same place
+        ' (60 to 67), which Apply maps back. With no stored value, the combo shows UTF-8.
+        cboEncoding.SelectedIndex = Array.IndexOf({"BigEndianUnicode", "Unicode", "ASCII", "UTF-8", "UTF-7", "UTF-32", "Default", "BestGuess"}, GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "UTF-8"))
         Return
 
 Error_Handler:
@@ -821,18 +821,19 @@ Error_Handler:
         Return "ok"
     End Function
     ''' <summary>
-    ''' Clearing first keeps repeated LoadValues calls from adding the list twice.
+    ''' Clearing first keeps repeated LoadValues calls from adding the list twice. The items are the
+    ''' language strings 60 to 67 that Apply compares the combo's text with.
     ''' </summary>
     Private Sub LoadEncoding()
         cboEncoding.Items.Clear()
-        cboEncoding.Items.Add("BigEndianUnicode")
-        cboEncoding.Items.Add("Unicode")
-        cboEncoding.Items.Add("ASCII")
-        cboEncoding.Items.Add("UTF-8")
-        cboEncoding.Items.Add("UTF-7")
-        cboEncoding.Items.Add("UTF-32")
-        cboEncoding.Items.Add("Default")
-        cboEncoding.Items.Add("BestGuess")
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 60))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 61))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 62))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 63))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 64))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 65))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 66))
+        cboEncoding.Items.Add(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 67))
     End Sub
 
     Private Sub WriteToLog(ByRef title As String, ByRef msg As String)
@@ -867,9 +868,8 @@ Error_Handler:
             End If
         End If
 
-        ' This block runs second and always assigns m_errorState, so the text sent to the host
-        ' reflects the CSV export settings. The vCard export state shows only through
-        ' cmdExport.Enabled.
+        ' This block runs second. A missing CSV export setting replaces the vCard block's error
+        ' text; complete CSV settings keep it, so the host still hears of a missing vCard setting.
         If txtExportOutlookFolder.Text = "" Then
             cmdCSVExportNow.Enabled = False
             m_errorState = "You must choose an outlook folder, containing contacts you wish to export."
@@ -881,7 +881,6 @@ Error_Handler:
                 m_errorState = "You must choose a destination folder location."
             Else
                 cmdCSVExportNow.Enabled = True
-                m_errorState = ""
             End If
         End If
 

@@ -86,7 +86,7 @@ Public Class PageTests
     <InlineData("Contacts", "", "", "", False, False, NoFolderError)>
     <InlineData("Contacts", "/tmp", "", "", True, False, NoFolderError)>
     <InlineData("", "", "Contacts", "", False, False, NoDestinationError)>
-    <InlineData("", "", "Contacts", "/tmp", False, True, "")>
+    <InlineData("", "", "Contacts", "/tmp", False, True, NoFolderError)>
     Sub FolderFields_SetExportButtonsAndErrorText(folder As String, saveFolder As String, csvFolder As String, csvSaveFolder As String,
                                                   exportEnabled As Boolean, csvExportEnabled As Boolean, errorText As String)
         Find(Of Control)(m_form, "txtOutlookFolder").Text = folder
@@ -138,6 +138,7 @@ Public Class PageTests
         m_form.Close()
         m_form = New HostForm()
         m_form.Show()
+        Assert.Equal(Strings("67"), TextOf("cboEncoding"))
         Click(m_form, "chkOlderVersionWanted")
         m_form.ApplyButton.PerformClick()
         Assert.Equal("BestGuess", Setting("Encoding"))

@@ -29,6 +29,25 @@ Public Class VCardTests
     End Sub
 
     <Fact>
+    Sub ImportNow_GoesToFolderOfAppliedIdsNotCachedOneOfSameName()
+        Dim form = OpenPage("ImportFolderName", "Contacts", "ImportFolderEntryId", "0000000003", "ImportFolderStoreId", "0000000000000001",
+                            "ImportCSVFolderName", "Contacts", "ImportCSVFolderEntryId", "0000000003", "ImportCSVFolderStoreId", "0000000000000001")
+        Dim other As New Outlook.MAPIFolder("Contacts", "0000000003", Outlook.OlItemType.olContactItem)
+        form.Host.OutlookApplication().GetNamespace("MAPI").Folders.Add(other)
+        Dim cards = WriteFile("two.vcf", TwoCards)
+        Click(form, "cmdImportNow", OpenFiles(cards))
+        Assert.Equal(2, other.Items.Count)
+        Click(form, "cmdOutlookImportFolder", PickFolder("Contacts"))
+        form.ApplyButton.PerformClick()
+        Click(form, "cmdImportNow", OpenFiles(cards))
+        Assert.Equal(2, ContactsFolder(form).Items.Count)
+        ' The CSV import's folder is the other one, of the same name as the cached one.
+        Click(form, "cmdCSVImportNow", OpenFiles(WriteFile("one.csv", "First Name,Last Name" & vbCrLf & "Cid,Day" & vbCrLf)))
+        Assert.Equal(3, other.Items.Count)
+        form.Close()
+    End Sub
+
+    <Fact>
     Sub ExportNow_WritesOneCardPerContact()
         Dim form = OpenPage()
         AddContact(ContactsFolder(form), "Ann", "Lee")
