@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Changing m_section leaves settings saved under the old key unread.
 ''' </summary>
-Module Globals_Renamed
+Module Globals
 
     '!! GENERIC GLOBAL VARIABLES
     Public Const m_section As String = "VCardConverter"
