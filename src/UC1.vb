@@ -570,16 +570,16 @@ Error_Handler:
 
         'here we'll determine which way the explorer button is switching, and if so, notify
         'the base to refresh the button
-        Dim tempstate As Integer
+        Dim previousButtonState As Integer
         lastLineNumber = 10.0
         ' The old value must be read before the new one is saved. Otherwise the comparison below
         ' would always see equal values, and the module would never be told to refresh its button.
         ' A missing value reads as 1, the checked state.
-        tempstate = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "EnableButton", 1))
+        previousButtonState = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "EnableButton", 1))
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "EnableButton", chkEnableExplorerButton.CheckState)
         ' Compares the stored integer with the CheckState value (0 unchecked, 1 checked, 2
         ' indeterminate). "RefreshButton" is sent only when the two differ.
-        If tempstate <> chkEnableExplorerButton.CheckState Then
+        If previousButtonState <> chkEnableExplorerButton.CheckState Then
             engine.YSSendMessageToModule("VCardConverter", "RefreshButton")
         End If
 
@@ -613,42 +613,42 @@ Error_Handler:
         End If
 
         lastLineNumber = 20.0
-        Dim str1 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 60)
-        Dim str2 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 61)
-        Dim str3 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 62)
-        Dim str4 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 63)
-        Dim str5 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 64)
-        Dim str6 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 65)
-        Dim str7 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 66)
-        Dim str8 As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 67)
+        Dim bigEndianUnicodeText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 60)
+        Dim unicodeText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 61)
+        Dim asciiText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 62)
+        Dim utf8Text As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 63)
+        Dim utf7Text As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 64)
+        Dim utf32Text As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 65)
+        Dim defaultText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 66)
+        Dim bestGuessText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 67)
         Dim comparestring As String
         lastLineNumber = 22.0
         comparestring = cboEncoding.Text
         ' The localized strings 60 to 67 map in order to BigEndianUnicode, Unicode, ASCII, UTF-8,
         ' UTF-7, UTF-32, Default and BestGuess. The stored value is the fixed name, not the
         ' displayed text.
-        If comparestring = str1 Then
+        If comparestring = bigEndianUnicodeText Then
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "BigEndianUnicode")
         Else
-            If comparestring = str2 Then
+            If comparestring = unicodeText Then
                 SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "Unicode")
             Else
-                If comparestring = str3 Then
+                If comparestring = asciiText Then
                     SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "ASCII")
                 Else
-                    If comparestring = str4 Then
+                    If comparestring = utf8Text Then
                         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "UTF-8")
                     Else
-                        If comparestring = str5 Then
+                        If comparestring = utf7Text Then
                             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "UTF-7")
                         Else
-                            If comparestring = str6 Then
+                            If comparestring = utf32Text Then
                                 SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "UTF-32")
                             Else
-                                If comparestring = str7 Then
+                                If comparestring = defaultText Then
                                     SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "Default")
                                 Else
-                                    If comparestring = str8 Then
+                                    If comparestring = bestGuessText Then
                                         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "Encoding", "BestGuess")
                                     Else
                                         ' Text that matches none of the eight strings is saved as
@@ -687,7 +687,7 @@ Error_Handler:
         Dim updateTheChecks As Boolean
         Dim updateTheExportChecks As Boolean
 
-        Dim MyLocation2 As System.Drawing.Rectangle
+        Dim explorerButtonBounds As System.Drawing.Rectangle
 
         Dim lastLineNumber As Integer = 0
 
@@ -699,9 +699,9 @@ Error_Handler:
         lblNumberOfContactsupdated.Visible = False
         lblProgress2B.Visible = False
         ' Forces the check box height to 25 pixels while keeping its position and width.
-        MyLocation2 = chkEnableExplorerButton.Bounds
-        MyLocation2.Height = 25
-        chkEnableExplorerButton.Bounds = MyLocation2
+        explorerButtonBounds = chkEnableExplorerButton.Bounds
+        explorerButtonBounds.Height = 25
+        chkEnableExplorerButton.Bounds = explorerButtonBounds
 
         lastLineNumber = 2.0
 
