@@ -132,7 +132,6 @@ Imports ElnetoShared
         ' file stay imported.
         On Error GoTo Error_Handler
         Dim vcard As VCardConverter.VCardConverterShared.CVCard
-        Dim x As Boolean
         Dim thisFile As String
 
         ' Import and export refuse to run while there are unapplied changes and show message 28
@@ -201,7 +200,7 @@ Imports ElnetoShared
                 For Each thisFile In OpenFileDialog1.FileNames
                     ' For each selected file, both counter labels (reset to "0" above) are passed
                     ' to CVCard along with the target folder.
-                    x = vcard.ImportFromFile(thisFile, lblNumberOfContacts, lblNumberOfContactsupdated, m_importFolder)
+                    vcard.ImportFromFile(thisFile, lblNumberOfContacts, lblNumberOfContactsupdated, m_importFolder)
                 Next
                 cmdImportNow.Enabled = True
             End If
@@ -219,7 +218,6 @@ Error_Handler:
 
         On Error GoTo Error_Handler
         Dim vcard As VCardConverter.VCardConverterShared.CVCard
-        Dim x As Boolean
         Dim thisFile As String
 
         If m_isDirty Then
@@ -276,7 +274,7 @@ Error_Handler:
                 vcard = New VCardConverter.VCardConverterShared.CVCard
                 vcard.olApp = m_host.OutlookApplication()
                 For Each thisFile In OpenFileDialog1.FileNames
-                    x = vcard.ImportFromCSVFile(thisFile, lblCSVNumberOfContacts, lblCSVNumberOfContactsupdated, m_importFolder)
+                    vcard.ImportFromCSVFile(thisFile, lblCSVNumberOfContacts, lblCSVNumberOfContactsupdated, m_importFolder)
                 Next
                 cmdCSVImportNow.Enabled = True
             End If
@@ -1078,7 +1076,6 @@ Error_Handler:
 
         ' When the folder cannot be resolved, nothing is exported and no message is shown.
         If Not theFolder Is Nothing Then
-            Dim csvvcard As New VCardConverter.CSVConverterShared.CSVConvert
             Dim vCard As New VCardConverter.VCardConverterShared.CVCard
 
             vCard.LangStrings = m_langStrings
@@ -1086,7 +1083,6 @@ Error_Handler:
             ' the parameter is ByRef.
             vCard.ExportToCSV(theFolder, (txtExportSaveFolder.Text))
 
-            csvvcard = Nothing
             GC.Collect()
         End If
     End Sub
