@@ -527,22 +527,22 @@ Error_Handler:
             End If
         End If
 
-        lastLineNumber = 2.0
+        lastLineNumber = 2
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "TempPath", saveDirectoryPath)
-        lastLineNumber = 4.0
+        lastLineNumber = 4
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "FolderName", m_folderName)
-        lastLineNumber = 6.0
+        lastLineNumber = 6
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "FolderEntryId", m_folderEntryId)
-        lastLineNumber = 8.0
+        lastLineNumber = 8
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "FolderStoreId", m_folderStoreId)
-        lastLineNumber = 10.0
+        lastLineNumber = 10
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportFolderName", m_importFolderName)
-        lastLineNumber = 12.0
+        lastLineNumber = 12
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportFolderEntryId", m_importFolderEntryId)
-        lastLineNumber = 14.0
+        lastLineNumber = 14
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportFolderStoreId", m_importFolderStoreId)
 
-        lastLineNumber = 16.0
+        lastLineNumber = 16
         saveCSVDirectoryPath = txtExportSaveFolder.Text
         If Trim(txtExportSaveFolder.Text) <> "" Then
             If saveCSVDirectoryPath.EndsWith("/") Or saveCSVDirectoryPath.EndsWith("\") Then
@@ -553,12 +553,12 @@ Error_Handler:
         End If
         ' The marker values restart here, so a reported marker from 6 to 16 can come from either
         ' half of the method.
-        lastLineNumber = 6.0
+        lastLineNumber = 6
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "SaveCSVTempPath", saveCSVDirectoryPath)
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OutlookFolderName", m_outlookFolderToExportName)
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OutlookFolderEntryId", m_outlookFolderToExportEntryId)
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OutlookFolderStoreId", m_outlookFolderToExportStoreId)
-        lastLineNumber = 8.0
+        lastLineNumber = 8
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportCSVFolderName", m_importCSVFolderName)
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportCSVFolderEntryId", m_importCSVFolderEntryId)
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportCSVFolderStoreId", m_importCSVFolderStoreId)
@@ -569,7 +569,7 @@ Error_Handler:
         'here we'll determine which way the explorer button is switching, and if so, notify
         'the base to refresh the button
         Dim previousButtonState As Integer
-        lastLineNumber = 10.0
+        lastLineNumber = 10
         ' The old value must be read before the new one is saved. Otherwise the comparison below
         ' would always see equal values, and the module would never be told to refresh its button.
         ' A missing value reads as 1, the checked state.
@@ -581,7 +581,7 @@ Error_Handler:
             engine.YSSendMessageToModule("VCardConverter", "RefreshButton")
         End If
 
-        lastLineNumber = 12.0
+        lastLineNumber = 12
         SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OlderVersionWanted", chkOlderVersionWanted.CheckState)
 
         ' Any non-zero CheckState counts as set, so an indeterminate box is saved as True.
@@ -591,26 +591,26 @@ Error_Handler:
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OverwriteWanted", False)
         End If
 
-        lastLineNumber = 14.0
+        lastLineNumber = 14
         If chkOverwritesWantedImport.CheckState Then
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OverwriteWantedImport", True)
         Else
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OverwriteWantedImport", False)
         End If
-        lastLineNumber = 16.0
+        lastLineNumber = 16
         If chkExportOverwritesWanted.CheckState Then
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ExportOverwriteWanted", True)
         Else
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ExportOverwriteWanted", False)
         End If
-        lastLineNumber = 18.0
+        lastLineNumber = 18
         If chkCSVOverwritesWantedImport.CheckState Then
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "CSVOverwriteWantedImport", True)
         Else
             SaveSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "CSVOverwriteWantedImport", False)
         End If
 
-        lastLineNumber = 20.0
+        lastLineNumber = 20
         Dim bigEndianUnicodeText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 60)
         Dim unicodeText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 61)
         Dim asciiText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 62)
@@ -620,7 +620,7 @@ Error_Handler:
         Dim defaultText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 66)
         Dim bestGuessText As String = CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 67)
         Dim comparestring As String
-        lastLineNumber = 22.0
+        lastLineNumber = 22
         comparestring = cboEncoding.Text
         ' The localized strings 60 to 67 map in order to BigEndianUnicode, Unicode, ASCII, UTF-8,
         ' UTF-7, UTF-32, Default and BestGuess. The stored value is the fixed name, not the
@@ -660,7 +660,7 @@ Error_Handler:
                 End If
             End If
         End If
-        lastLineNumber = 24.0
+        lastLineNumber = 24
         engine = Nothing
         ' Reached only when every save above succeeded. After an error the control stays dirty, so
         ' import and export stay blocked, but the settings saved before the failing step are kept.
@@ -701,34 +701,34 @@ Error_Handler:
         explorerButtonBounds.Height = 25
         chkEnableExplorerButton.Bounds = explorerButtonBounds
 
-        lastLineNumber = 2.0
+        lastLineNumber = 2
 
         ' GetSetting without a default returns an empty string when the key is missing, which
         ' leaves the export button disabled.
         txtSaveFolder.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "TempPath")
         m_folderName = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "FolderName")
-        lastLineNumber = 4.0
+        lastLineNumber = 4
         txtOutlookFolder.Text = m_folderName
-        lastLineNumber = 6.0
+        lastLineNumber = 6
         m_folderEntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "FolderEntryId")
-        lastLineNumber = 8.0
+        lastLineNumber = 8
         m_folderStoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "FolderStoreId")
 
-        lastLineNumber = 10.0
+        lastLineNumber = 10
         m_importFolderName = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportFolderName")
-        lastLineNumber = 12.0
+        lastLineNumber = 12
         txtOutlookImportFolder.Text = m_importFolderName
-        lastLineNumber = 14.0
+        lastLineNumber = 14
         m_importFolderEntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportFolderEntryId")
-        lastLineNumber = 16.0
+        lastLineNumber = 16
         m_importFolderStoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportFolderStoreId")
 
         ' CInt throws on a non-numeric stored value, which ends the load at this point.
         chkEnableExplorerButton.CheckState = CInt(GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "EnableButton", "1"))
-        lastLineNumber = 18.0
+        lastLineNumber = 18
         chkEnableExplorerButton.Enabled = False
 
-        lastLineNumber = 20.0
+        lastLineNumber = 20
         ' Stored as an integer CheckState; a missing value means unchecked.
         chkOlderVersionWanted.CheckState = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OlderVersionWanted", 0)
         ' SaveSetting stored these as "True" or "False", which convert back to Boolean here.
@@ -736,19 +736,19 @@ Error_Handler:
         ' merges.
         updateTheChecks = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OverwriteWanted", False)
         If updateTheChecks Then
-            lastLineNumber = 22.0
+            lastLineNumber = 22
             chkOverwritesWanted.CheckState = CheckState.Checked
         Else
-            lastLineNumber = 24.0
+            lastLineNumber = 24
             chkOverwritesWanted.CheckState = CheckState.Unchecked
         End If
 
         updateTheChecks = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OverwriteWantedImport", True)
         If updateTheChecks Then
-            lastLineNumber = 26.0
+            lastLineNumber = 26
             chkOverwritesWantedImport.CheckState = CheckState.Checked
         Else
-            lastLineNumber = 28.0
+            lastLineNumber = 28
             chkOverwritesWantedImport.CheckState = CheckState.Unchecked
         End If
 
@@ -761,43 +761,43 @@ Error_Handler:
         lblCSVNumberOfContactsupdated.Visible = False
         lblCSVProgress2B.Visible = False
 
-        lastLineNumber = 30.0
+        lastLineNumber = 30
         txtExportSaveFolder.Text = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "SaveCSVTempPath")
         m_outlookFolderToExportName = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OutlookFolderName")
-        lastLineNumber = 32.0
+        lastLineNumber = 32
         txtExportOutlookFolder.Text = m_outlookFolderToExportName
-        lastLineNumber = 34.0
+        lastLineNumber = 34
         m_outlookFolderToExportEntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OutlookFolderEntryId")
-        lastLineNumber = 36.0
+        lastLineNumber = 36
         m_outlookFolderToExportStoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "OutlookFolderStoreId")
 
-        lastLineNumber = 38.0
+        lastLineNumber = 38
         m_importCSVFolderName = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportCSVFolderName")
-        lastLineNumber = 40.0
+        lastLineNumber = 40
         txtCSVOutlookImportFolder.Text = m_importCSVFolderName
-        lastLineNumber = 42.0
+        lastLineNumber = 42
         m_importCSVFolderEntryId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportCSVFolderEntryId")
-        lastLineNumber = 44.0
+        lastLineNumber = 44
         m_importCSVFolderStoreId = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ImportCSVFolderStoreId")
 
         updateTheExportChecks = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "ExportOverwriteWanted", False)
         If updateTheExportChecks Then
-            lastLineNumber = 46.0
+            lastLineNumber = 46
             chkExportOverwritesWanted.CheckState = CheckState.Checked
         Else
-            lastLineNumber = 48.0
+            lastLineNumber = 48
             chkExportOverwritesWanted.CheckState = CheckState.Unchecked
         End If
 
         updateTheExportChecks = GetSetting(CYSUtil.YSUtil_GetAppTitle(), "VCardConverter", "CSVOverwriteWantedImport", True)
         If updateTheExportChecks Then
-            lastLineNumber = 50.0
+            lastLineNumber = 50
             chkCSVOverwritesWantedImport.CheckState = CheckState.Checked
         Else
-            lastLineNumber = 52.0
+            lastLineNumber = 52
             chkCSVOverwritesWantedImport.CheckState = CheckState.Unchecked
         End If
-        lastLineNumber = 54.0
+        lastLineNumber = 54
         LoadEncoding()
 
         ' The stored value is the fixed name; the combo shows the language string of the same place
