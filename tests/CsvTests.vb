@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 12 and 13, importing and exporting CSV files, and the CSV rules of CVCard and CSVConvert.
+''' Importing and exporting CSV files, and the CSV rules of CVCard and CSVConvert.
 ''' </summary>
 Public Class CsvTests
     Inherits ConverterTests

@@ -1,5 +1,6 @@
 ''' <summary>
-''' Jobs 1 to 9 and 14 to 16 of the page, as PropHost runs it, and the rules they rest on.
+''' Opening the page, choosing folders, changing options, Apply, the refusal while dirty, hot help,
+''' Enabled and LoadValues, as PropHost runs the page, and the rules they rest on.
 ''' </summary>
 Public Class PageTests
     Implements IDisposable

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 10 and 11, importing and exporting vCards, and CVCard's rules.
+''' Importing and exporting vCards, and CVCard's rules.
 ''' </summary>
 Public Class VCardTests
     Inherits ConverterTests
