@@ -137,7 +137,7 @@ Imports ElnetoShared
         ' Import and export refuse to run while there are unapplied changes and show message 28
         ' instead. This way the action always uses the folder choices that Apply has saved.
         If m_isDirty Then
-            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), 0, "VCard Converter")
+            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), vbOKOnly, "VCard Converter")
             Exit Sub
         End If
 
@@ -210,7 +210,7 @@ Imports ElnetoShared
 
 Error_Handler:
 
-        CYSUtil.YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, 0, "VCardConverter.cmdImportNow")
+        CYSUtil.YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, vbOKOnly, "VCardConverter.cmdImportNow")
         cmdImportNow.Enabled = True
         Exit Sub
     End Sub
@@ -221,7 +221,7 @@ Error_Handler:
         Dim thisFile As String
 
         If m_isDirty Then
-            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), 0, "VCard Converter")
+            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), vbOKOnly, "VCard Converter")
             Exit Sub
         End If
 
@@ -284,7 +284,7 @@ Error_Handler:
 
 Error_Handler:
 
-        CYSUtil.YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, 0, "VCardConverter.cmdCSVImportNow")
+        CYSUtil.YSUtil_MsgBox("Error occurred.  Reason: " & Err.Description, vbOKOnly, "VCardConverter.cmdCSVImportNow")
         cmdCSVImportNow.Enabled = True
         Exit Sub
     End Sub
@@ -386,7 +386,7 @@ Error_Handler:
 
     Private Sub cmdExport_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExport.Click
         If m_isDirty Then
-            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), 0, "VCard Converter")
+            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), vbOKOnly, "VCard Converter")
             Exit Sub
         End If
 
@@ -1064,7 +1064,7 @@ Error_Handler:
 
     Private Sub cmdCSVExportNow_Click(sender As Object, e As EventArgs) Handles cmdCSVExportNow.Click
         If m_isDirty Then
-            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), 0, "VCard Converter")
+            MsgBox(CYSUtil.YSUtil_GetHelpForControl(m_langStrings, 28), vbOKOnly, "VCard Converter")
             Exit Sub
         End If
 
